@@ -87,6 +87,143 @@ Friend MustInherit Class ThemeContainerControl
         ' leaving a one-pixel margin on each side.
         G.DrawRectangle(p2, rect.X + 1, rect.Y + 1, rect.Width - 3, rect.Height - 3)
     End Sub
+
+    ''' <summary>
+    ''' Fills the rectangle with a linear gradient from c1 to c2 at the given angle in degrees.
+    ''' </summary>
+    Protected Sub DrawGradient(ByVal c1 As Color, ByVal c2 As Color, ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer, ByVal angle As Single)
+        _Rectangle = New Rectangle(x, y, width, height)
+        _Gradient = New Drawing2D.LinearGradientBrush(_Rectangle, c1, c2, angle)
+        G.FillRectangle(_Gradient, _Rectangle)
+    End Sub
+
+    ''' <summary>
+    ''' The height of the top band that DrawText centres its text in.
+    ''' </summary>
+    Protected Overridable ReadOnly Property TextHeight As Integer
+        Get
+            Return Height
+        End Get
+    End Property
+
+    Protected Sub DrawText(ByVal a As HorizontalAlignment, ByVal c As Color, ByVal x As Integer)
+        DrawText(a, c, x, 0)
+    End Sub
+
+    ''' <summary>
+    ''' Draws Text in Font, vertically centred in TextHeight and moved down by y. x is the margin
+    ''' from the left edge, or from the right edge when a is Right.
+    ''' </summary>
+    Protected Sub DrawText(ByVal a As HorizontalAlignment, ByVal c As Color, ByVal x As Integer, ByVal y As Integer)
+        If String.IsNullOrEmpty(Text) Then Exit Sub
+        Dim s As SizeF = G.MeasureString(Text, Font)
+        Dim left As Single = x
+        If a = HorizontalAlignment.Center Then left = (Width - s.Width) / 2
+        If a = HorizontalAlignment.Right Then left = Width - s.Width - x
+        G.DrawString(Text, Font, New SolidBrush(c), left, y + (TextHeight - s.Height) / 2)
+    End Sub
+End Class
+
+Friend MustInherit Class Theme
+    Inherits ThemeContainerControl
+
+    Private _TransparencyKey As Color
+    ''' <summary>
+    ''' The colour that the form shows through; it is handed to the form that holds the theme.
+    ''' </summary>
+    Property TransparencyKey As Color
+        Get
+            Return _TransparencyKey
+        End Get
+        Set(ByVal value As Color)
+            _TransparencyKey = value
+            If ParentForm IsNot Nothing Then ParentForm.TransparencyKey = value
+            Invalidate()
+        End Set
+    End Property
+
+    Private _MoveHeight As Integer
+    ''' <summary>
+    ''' The top band that holds the title and drags the form.
+    ''' </summary>
+    Property MoveHeight As Integer
+        Get
+            Return _MoveHeight
+        End Get
+        Set(ByVal value As Integer)
+            _MoveHeight = value
+            Invalidate()
+        End Set
+    End Property
+
+    Protected Overrides ReadOnly Property TextHeight As Integer
+        Get
+            Return _MoveHeight
+        End Get
+    End Property
+
+    Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
+        TransparencyKey = _TransparencyKey
+        MyBase.OnParentChanged(e)
+    End Sub
+
+    ' Where the band was pressed, while the form is dragged; Nothing otherwise.
+    Private MoveFrom As Point?
+
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        If e.Button = MouseButtons.Left AndAlso e.Y < _MoveHeight AndAlso ParentForm IsNot Nothing Then MoveFrom = e.Location
+        MyBase.OnMouseDown(e)
+    End Sub
+
+    ''' <summary>
+    ''' The form moves with the pointer, so the pressed point stays under it.
+    ''' </summary>
+    Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+        If MoveFrom.HasValue Then ParentForm.Location += New Size(e.X - MoveFrom.Value.X, e.Y - MoveFrom.Value.Y)
+        MyBase.OnMouseMove(e)
+    End Sub
+
+    Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+        MoveFrom = Nothing
+        MyBase.OnMouseUp(e)
+    End Sub
+End Class
+
+Friend MustInherit Class ThemeControl
+    Inherits ThemeContainerControl
+
+    Private _MouseState As MouseState
+    Property MouseState As MouseState
+        Get
+            Return _MouseState
+        End Get
+        Set(ByVal value As MouseState)
+            _MouseState = value
+            Invalidate()
+        End Set
+    End Property
+
+    Property Image As Image
+
+    Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
+        MouseState = MouseState.Over
+        MyBase.OnMouseEnter(e)
+    End Sub
+
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        MouseState = MouseState.Down
+        MyBase.OnMouseDown(e)
+    End Sub
+
+    Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+        MouseState = MouseState.Over
+        MyBase.OnMouseUp(e)
+    End Sub
+
+    Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+        MouseState = MouseState.None
+        MyBase.OnMouseLeave(e)
+    End Sub
 End Class
 
 #End Region
