@@ -111,16 +111,20 @@ Friend MustInherit Class ThemeContainerControl
     End Sub
 
     ''' <summary>
-    ''' Draws Text in Font, vertically centred in TextHeight and moved down by y. x is the margin
-    ''' from the left edge, or from the right edge when a is Right.
+    ''' Draws Text in Font on one line, vertically centred in TextHeight and moved down by y. x is
+    ''' the margin from the left edge, or from the right edge when a is Right.
     ''' </summary>
     Protected Sub DrawText(ByVal a As HorizontalAlignment, ByVal c As Color, ByVal x As Integer, ByVal y As Integer)
-        If String.IsNullOrEmpty(Text) Then Exit Sub
-        Dim s As SizeF = G.MeasureString(Text, Font)
-        Dim left As Single = x
-        If a = HorizontalAlignment.Center Then left = (Width - s.Width) / 2
-        If a = HorizontalAlignment.Right Then left = Width - s.Width - x
-        G.DrawString(Text, Font, New SolidBrush(c), left, y + (TextHeight - s.Height) / 2)
+        Dim format As New StringFormat(StringFormatFlags.NoWrap) With {.LineAlignment = StringAlignment.Center}
+        Dim area As New Rectangle(x, y, Width - x, TextHeight)
+        If a = HorizontalAlignment.Center Then
+            format.Alignment = StringAlignment.Center
+            area = New Rectangle(0, y, Width, TextHeight)
+        ElseIf a = HorizontalAlignment.Right Then
+            format.Alignment = StringAlignment.Far
+            area = New Rectangle(0, y, Width - x, TextHeight)
+        End If
+        G.DrawString(Text, Font, New SolidBrush(c), area, format)
     End Sub
 End Class
 
