@@ -27,8 +27,9 @@ Public Class ThemesTests
         Dim button As New Button With {.Size = New Size(90, 25), .Text = "open ..."}
         Raise(button, "OnMouseEnter", EventArgs.Empty)
         Assert.Equal(MouseState.Over, button.MouseState)
-        Assert.NotEmpty(Pixels(Draw(button), Red))
-        Dim text As List(Of Point) = Pixels(Draw(button), Dark)
+        Dim over As Bitmap = Draw(button)
+        Assert.NotEmpty(Pixels(over, Red))
+        Dim text As List(Of Point) = Pixels(over, Dark)
         Assert.InRange(text.Min(Function(p) p.X) + text.Max(Function(p) p.X) - button.Width, -2, 2)
         Raise(button, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
         Assert.Equal(MouseState.Down, button.MouseState)
