@@ -49,11 +49,10 @@ Public Class Form1
             TextBoxOFVersion.Text = CStr(CInt(reader.ReadInt16()))
             reader.Close()
 
+            ButtonOpen.Enabled = False
+            ButtonSave.Enabled = True
+            GroupBox1.Enabled = True
         End If
-
-        ButtonOpen.Enabled = False
-        ButtonSave.Enabled = True
-        GroupBox1.Enabled = True
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

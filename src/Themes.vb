@@ -48,6 +48,8 @@ Friend MustInherit Class ThemeContainerControl
             ' The bitmap is rebuilt for every size, since the Bitmap constructor rejects a zero
             ' width or height. Anything drawn before the resize is lost, so Invalidate repaints
             ' it.
+            G.Dispose()
+            B.Dispose()
             B = New Bitmap(Width, Height)
             G = Graphics.FromImage(B)
             Invalidate()
@@ -83,8 +85,9 @@ Friend MustInherit Class ThemeContainerControl
     End Sub
 
     Protected Sub DrawBorders(ByVal p1 As Pen, ByVal p2 As Pen, ByVal rect As Rectangle)
-        ' DrawRectangle covers width+1 pixels. For a width of 100 this draws columns 1 to 98,
-        ' leaving a one-pixel margin on each side.
+        ' DrawRectangle covers width+1 pixels. For a width of 100 p1 draws columns 0 to 99 and
+        ' p2 columns 1 to 98 inside it.
+        G.DrawRectangle(p1, rect.X, rect.Y, rect.Width - 1, rect.Height - 1)
         G.DrawRectangle(p2, rect.X + 1, rect.Y + 1, rect.Width - 3, rect.Height - 3)
     End Sub
 
@@ -95,6 +98,7 @@ Friend MustInherit Class ThemeContainerControl
         _Rectangle = New Rectangle(x, y, width, height)
         _Gradient = New Drawing2D.LinearGradientBrush(_Rectangle, c1, c2, angle)
         G.FillRectangle(_Gradient, _Rectangle)
+        _Gradient.Dispose()
     End Sub
 
     ''' <summary>
@@ -124,7 +128,10 @@ Friend MustInherit Class ThemeContainerControl
             format.Alignment = StringAlignment.Far
             area = New Rectangle(0, y, Width - x, TextHeight)
         End If
-        G.DrawString(Text, Font, New SolidBrush(c), area, format)
+        Using brush As New SolidBrush(c)
+            G.DrawString(Text, Font, brush, area, format)
+        End Using
+        format.Dispose()
     End Sub
 End Class
 
@@ -265,7 +272,9 @@ Friend Class YoutubeTheme
         G.Clear(Color.White)
 
         ' For a Width of 400 this fills x 14 to 383, leaving a 16-pixel margin on the right.
-        G.FillRectangle(New SolidBrush(Color.FromArgb(224, 224, 224)), 14, MoveHeight, Width - 30, Height - MoveHeight - 10)
+        Using brush As New SolidBrush(Color.FromArgb(224, 224, 224))
+            G.FillRectangle(brush, 14, MoveHeight, Width - 30, Height - MoveHeight - 10)
+        End Using
         DrawGradient(Color.FromArgb(220, 220, 220), Color.White, 0, -12, Width, MoveHeight, 90)
 
         If _TitleAlign = HorizontalAlignment.Center Then
@@ -278,6 +287,8 @@ Friend Class YoutubeTheme
 
         DrawBorders(P2, P1, ClientRectangle)
         DrawCorners(Color.Fuchsia, ClientRectangle)
+        P1.Dispose()
+        P2.Dispose()
     End Sub
 End Class
 
@@ -318,14 +329,21 @@ Friend Class Button
                 With G1
                     Dim lg As New Drawing2D.LinearGradientBrush(G1, Color.FromArgb(238, 238, 238), Color.FromArgb(240, 240, 240), 90S)
                     G.FillRectangle(lg, G1)
+                    lg.Dispose()
                 End With
 
-                DrawBorders(New Pen(Color.FromArgb(240, 240, 240)), New Pen(Color.FromArgb(190, 190, 190)), ClientRectangle)
+                Using outer As New Pen(Color.FromArgb(240, 240, 240)), inner As New Pen(Color.FromArgb(190, 190, 190))
+                    DrawBorders(outer, inner, ClientRectangle)
+                End Using
                 DrawText(HorizontalAlignment.Center, Color.Gray, 0)
         End Select
 
         DrawCorners(Color.FromArgb(240, 240, 240), ClientRectangle)
-        DrawText(HorizontalAlignment.Center, Color.Gray, 0)
+        If MouseState <> MouseState.Over Then DrawText(HorizontalAlignment.Center, Color.Gray, 0)
+        P1.Dispose()
+        P2.Dispose()
+        P11.Dispose()
+        P12.Dispose()
 
     End Sub
 End Class
@@ -381,6 +399,8 @@ Friend Class Checkbox
         G.DrawRectangle(P1, 1, 1, 12, 12)
 
         DrawText(HorizontalAlignment.Left, Color.Black, 17, 0)
+        P1.Dispose()
+        P2.Dispose()
     End Sub
 
     Sub changeCheck() Handles Me.Click
@@ -450,7 +470,9 @@ Friend Class ProgressBar
         ' The border is drawn after the fill so it covers the fill's last column when Value equals
         ' Maximum.
         G.DrawRectangle(Border, 0, 0, Width - 1, Height - 1)
-        DrawBorders(New Pen(Color.FromArgb(200, 200, 200)), New Pen(Color.FromArgb(240, 240, 240)), ClientRectangle)
+        Using outer As New Pen(Color.FromArgb(200, 200, 200)), inner As New Pen(Color.FromArgb(240, 240, 240))
+            DrawBorders(outer, inner, ClientRectangle)
+        End Using
         DrawCorners(Color.FromArgb(224, 224, 224), ClientRectangle)
     End Sub
 

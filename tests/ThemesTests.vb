@@ -1,3 +1,5 @@
+Imports System.Reflection
+
 Public Class ThemesTests
 
     ''' <summary>
@@ -28,8 +30,8 @@ Public Class ThemesTests
         Raise(button, "OnMouseEnter", EventArgs.Empty)
         Assert.Equal(MouseState.Over, button.MouseState)
         Dim over As Bitmap = Draw(button)
-        Assert.NotEmpty(Pixels(over, Red))
-        Dim text As List(Of Point) = Pixels(over, Dark)
+        Dim text As List(Of Point) = Pixels(over, Red)
+        Assert.NotEmpty(text)
         Assert.InRange(text.Min(Function(p) p.X) + text.Max(Function(p) p.X) - button.Width, -2, 2)
         Raise(button, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
         Assert.Equal(MouseState.Down, button.MouseState)
@@ -90,6 +92,9 @@ Public Class ThemesTests
     <Fact>
     Public Sub NoRoundingLeavesTheCornersAndAllowTransparentTakesATransparentBackColor()
         Dim button As New Button With {.Size = New Size(90, 25)}
+        Dim before As Bitmap = DirectCast(GetType(ThemeContainerControl).GetField("B", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(button), Bitmap)
+        button.Width = 100
+        Assert.Throws(Of ArgumentException)(Function() before.Width)
         Assert.Equal(Color.FromArgb(240, 240, 240).ToArgb(), Draw(button).GetPixel(0, 0).ToArgb())
         button.NoRounding = True
         Assert.NotEqual(Color.FromArgb(240, 240, 240).ToArgb(), Draw(button).GetPixel(0, 0).ToArgb())
