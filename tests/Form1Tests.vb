@@ -42,9 +42,7 @@ Public Class Form1Tests
         Assert.InRange(form.Top + form.Height \ 2 - (screen.Top + screen.Height \ 2), -1, 1)
         Assert.Equal({"open ...", "save ...", "close ..."}, {form.ButtonOpen.Text, form.ButtonSave.Text, form.ButtonClose.Text})
         Assert.Equal(16, form.Icon.Width)
-        Assert.True(form.ButtonOpen.Enabled)
-        Assert.False(form.ButtonSave.Enabled)
-        Assert.False(form.GroupBox1.Enabled)
+        Assert.Equal({True, False, False}, {form.ButtonOpen.Enabled, form.ButtonSave.Enabled, form.GroupBox1.Enabled})
     End Sub
 
     <Fact>
@@ -55,16 +53,12 @@ Public Class Form1Tests
         form.Show()
         Answer(Sub(dialog) dialog.Close())
         Raise(form.ButtonOpen, "OnClick", EventArgs.Empty)
-        Assert.True(form.ButtonOpen.Enabled)
-        Assert.False(form.ButtonSave.Enabled)
-        Assert.False(form.GroupBox1.Enabled)
+        Assert.Equal({True, False, False}, {form.ButtonOpen.Enabled, form.ButtonSave.Enabled, form.GroupBox1.Enabled})
         OpenThroughDialog(form, editBin)
         Assert.Equal(plain, File.ReadAllBytes(editBin & ".bak"))
         Assert.Equal("Datapacket: 2.0.0", form.Label3.Text)
         Assert.Equal(1, form.ComboBoxVersion.SelectedIndex)
-        Assert.False(form.ButtonOpen.Enabled)
-        Assert.True(form.ButtonSave.Enabled)
-        Assert.True(form.GroupBox1.Enabled)
+        Assert.Equal({False, True, True}, {form.ButtonOpen.Enabled, form.ButtonSave.Enabled, form.GroupBox1.Enabled})
     End Sub
 
     <Fact>
