@@ -28,9 +28,7 @@ Public Class Form1
         openFileDialog.FileName = "EDIT.bin"
         openFileDialog.Title = "Datei Öffnen"
         If openFileDialog.ShowDialog = DialogResult.OK Then
-            Dim path As String
-            path = openFileDialog.FileName
-            textBoxPfadOF.Text = path
+            textBoxPfadOF.Text = openFileDialog.FileName
 
             'Decrypt File
             Dim buf() As Byte = File.ReadAllBytes(openFileDialog.FileName)
@@ -46,7 +44,7 @@ Public Class Form1
             ' The version is a little-endian Int16 at byte 788, so 200 is stored as C8 00. Save
             ' writes the same offset.
             reader.BaseStream.Position = 788
-            TextBoxOFVersion.Text = CStr(CInt(reader.ReadInt16()))
+            TextBoxOFVersion.Text = CStr(reader.ReadInt16())
             reader.Close()
 
             ButtonOpen.Enabled = False
@@ -92,10 +90,8 @@ Public Class Form1
         'Write Change in Bak
         Dim bw As New BinaryWriter(File.Open(textBoxPfadOF.Text & ".bak", FileMode.Open))
         bw.BaseStream.Position = 788
-        Dim zNumber As Int16
         ' CShort throws on empty or non-numeric text, or on a value outside -32768 to 32767.
-        zNumber = CShort(TextBoxOFVersion.Text)
-        bw.Write(zNumber)
+        bw.Write(CShort(TextBoxOFVersion.Text))
         bw.Close()
 
 
