@@ -299,17 +299,11 @@ End Class
 Friend Class Button
     Inherits ThemeControl
 
-    Private P1, P2, P11, P12 As Pen
+    Private P2, P11, P12 As Pen
     Public Overrides Sub PaintHook()
-        P1 = New Pen(Color.FromArgb(225, 225, 225))
         P2 = New Pen(Color.FromArgb(205, 205, 205))
         P11 = New Pen(Color.FromArgb(225, 225, 225))
         P12 = New Pen(Color.FromArgb(200, 200, 200))
-
-        Dim BorderClr As Color = Color.FromArgb(243, 243, 243)
-        Dim TitleBarClr As Color = Color.FromArgb(245, 245, 245)
-        Dim Clr As Color = Color.FromArgb(245, 245, 245)
-        Dim Clr2 As Color = Color.FromArgb(247, 247, 247)
 
         G.Clear(Color.FromArgb(240, 240, 240))
 
@@ -326,11 +320,9 @@ Friend Class Button
                 DrawText(HorizontalAlignment.Center, Color.Red, 0)
             Case MouseState.Down
                 Dim G1 As New Rectangle(0, -3, Width, Height \ 2)
-                With G1
-                    Dim lg As New Drawing2D.LinearGradientBrush(G1, Color.FromArgb(238, 238, 238), Color.FromArgb(240, 240, 240), 90S)
-                    G.FillRectangle(lg, G1)
-                    lg.Dispose()
-                End With
+                Dim lg As New Drawing2D.LinearGradientBrush(G1, Color.FromArgb(238, 238, 238), Color.FromArgb(240, 240, 240), 90)
+                G.FillRectangle(lg, G1)
+                lg.Dispose()
 
                 Using outer As New Pen(Color.FromArgb(240, 240, 240)), inner As New Pen(Color.FromArgb(190, 190, 190))
                     DrawBorders(outer, inner, ClientRectangle)
@@ -340,7 +332,6 @@ Friend Class Button
 
         DrawCorners(Color.FromArgb(240, 240, 240), ClientRectangle)
         If MouseState <> MouseState.Over Then DrawText(HorizontalAlignment.Center, Color.Gray, 0)
-        P1.Dispose()
         P2.Dispose()
         P11.Dispose()
         P12.Dispose()
@@ -376,8 +367,6 @@ Friend Class Checkbox
     Private P1, P2 As Pen
     Public Overrides Sub PaintHook()
 
-        Dim b As Boolean = True
-
         P1 = New Pen(Color.FromArgb(250, 250, 250))
         P2 = New Pen(Color.FromArgb(160, 160, 160))
 
@@ -388,8 +377,7 @@ Friend Class Checkbox
             Case False
                 DrawGradient(Color.FromArgb(215, 215, 215), Color.FromArgb(220, 220, 220), 0, 0, 15, 15, 90)
 
-            ' b is True, so this case matches a checked box.
-            Case b
+            Case True
                 DrawGradient(Color.FromArgb(160, 26, 26), Color.FromArgb(143, 16, 16), 3, 3, 9, 9, 90)
         End Select
 
@@ -405,14 +393,12 @@ Friend Class Checkbox
 
     Sub changeCheck() Handles Me.Click
 
-        Dim b As Boolean = True
-
         Select Case CheckedState
 
             Case False
                 CheckedState = True
 
-            Case b
+            Case True
                 CheckedState = False
         End Select
 
